@@ -552,7 +552,7 @@ Bail:
 		Timer1.Enabled = False
 		' saves preferences
 		Dim myStream As IO.StreamWriter
-		myStream = New IO.StreamWriter(Application.StartupPath & "\autoBackup.cfg", False)
+		myStream = New IO.StreamWriter(Application.StartupPath & "\autobackup.cfg", False)
 		myStream.WriteLine("FolderWatch=" & txt_watchpath.Text)
 		myStream.WriteLine("FolderTo=" & saveFolder.Text)
 		myStream.WriteLine("numberOfCopies=" & numberOfCopies.Value)
