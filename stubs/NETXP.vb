@@ -114,6 +114,11 @@ Namespace NETXP.Controls.Docking
 				Text = value
 			End Set
 		End Property
+
+		' The tab control sizes its pages, and the page's anchors then place its controls; scaling
+		' the page with the form as well would stretch them past the page's edge.
+		Protected Overrides Sub ScaleCore(ByVal dx As Single, ByVal dy As Single)
+		End Sub
 	End Class
 
 End Namespace

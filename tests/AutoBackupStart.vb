@@ -1,24 +1,26 @@
 Imports AutoExtract
 
 ''' <summary>
-''' Starts AutoBackup once for the whole collection, as Sub main does: a settings file naming a
-''' fresh source and backup folder, then the main form shown (Form1_Load).
+''' AutoBackup as the tests start it: a settings file naming a fresh source and backup folder, one
+''' exclusion and no licence, then Sub main (see UI).
 ''' </summary>
 Public Class AutoBackupStart
     Implements IDisposable
 
-    Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "autobackup-test-" & Guid.NewGuid().ToString("N"))
-    Public ReadOnly Source As String = Path.Combine(Root, "src")
-    Public ReadOnly Backup As String = Path.Combine(Root, "bk")
-    Public ReadOnly StartBoxes As List(Of String)
+    Public Shared ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "autobackup-test-" & Guid.NewGuid().ToString("N"))
+    Public Shared ReadOnly Source As String = Path.Combine(Root, "src")
+    Public Shared ReadOnly Backup As String = Path.Combine(Root, "bk")
 
-    Public Sub New()
+    Public Shared Sub WriteSettings()
         Directory.CreateDirectory(Source)
         Directory.CreateDirectory(Backup)
         File.WriteAllLines(Setting("autobackup.cfg"), {"FolderWatch=" & Source, "FolderTo=" & Backup, "StartMonOnRun=True", "welcomeTip=True", "logfile=True", "rename=filename.ext.bk0000"})
         File.WriteAllLines(Setting("exclusions.cfg"), {".tmp"})
         File.Delete(Setting("licence.key"))
-        StartBoxes = UI.Run(Sub() mainForm.Show())
+    End Sub
+
+    Public Sub New()
+        UI.Run(Sub() Return)
     End Sub
 
     ''' <summary>Takes the tray icon away, as Sub main does once the program ends.</summary>

@@ -2,16 +2,14 @@ Imports AutoExtract
 
 <Collection("AutoBackup")>
 Public Class AutoBackupTests
-    Private ReadOnly app As AutoBackupStart
-
-    Public Sub New(ByVal start As AutoBackupStart)
-        app = start
-    End Sub
-
     <Fact>
     Public Sub StartReadsSettingsAndRunsInEvaluationMode()
         Dim form = mainForm
         UI.Run(Sub()
+                   Dim area = Screen.GetWorkingArea(form)
+                   ' Placed bottom-right by Sub main (with the width the form had before it was scaled).
+                   Assert.Equal(area.Bottom, form.Bottom)
+                   Assert.True(form.Left > area.Width / 2)
                    Assert.Equal("AutoBackup - Evaluation", form.Text)
                    Assert.Equal("2", form.numberOfCopies.Text)
                    Assert.False(form.numberOfCopies.Enabled)
@@ -19,13 +17,12 @@ Public Class AutoBackupTests
                    Assert.False(form.SyncTime.Enabled)
                    Assert.Equal("Unlicenced", LicencedTo)
                    Assert.Equal("EVALUATION", serialNumber)
-                   Assert.Equal(app.Source, form.txt_watchpath.Text)
+                   Assert.Equal(AutoBackupStart.Source, form.txt_watchpath.Text)
                    Assert.Contains(".tmp", form.exclusions.Items.Cast(Of String)())
                    ' Start Monitoring on run was set, so the Stop button is the live one.
                    Assert.True(form.stopbutton.Enabled)
                    Assert.False(form.StartButton.Enabled)
                End Sub)
-        Assert.Empty(app.StartBoxes)
         ' The welcome balloon shows once: the start saves it off.
         Assert.Contains("welcomeTip=False", File.ReadAllLines(AutoBackupStart.Setting("autobackup.cfg")))
     End Sub

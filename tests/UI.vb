@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Threading
 
 ''' <summary>
-''' Runs the product's forms on one UI thread with its own message loop, the way Application.Run
-''' does in the programs. Every message box that an action opens is answered with its first button
+''' Runs the product's forms on one UI thread, whose message loop is AutoBackup's own: the thread
+''' starts the program through its Sub main, on the settings that AutoBackupStart writes first. Every message box that an action opens is answered with its first button
 ''' (OK), and its text is kept for the test to read.
 ''' </summary>
 Public Module UI
@@ -12,13 +12,14 @@ Public Module UI
 
     Private Sub Start()
         If uiThread IsNot Nothing Then Return
+        AutoBackupStart.WriteSettings()
         Dim ready As New ManualResetEvent(False)
         Dim loopThread As New Thread(Sub()
                                          Dim anchor As New Control()
                                          anchor.CreateControl()
                                          uiThread = anchor
                                          ready.Set()
-                                         Application.Run()
+                                         AutoExtract._static.main()
                                      End Sub)
         loopThread.SetApartmentState(ApartmentState.STA)
         loopThread.IsBackground = True

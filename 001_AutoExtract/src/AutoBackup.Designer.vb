@@ -689,7 +689,7 @@ Partial Public Class AutoBackup
 		Me.MinimizeBox = False
 		Me.MinimumSize = New System.Drawing.Size(312, 366)
 		Me.Name = "AutoBackup"
-		Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+		Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
 		Me.Text = "AutoBackup"
 		CType(Me.TabControl2, System.ComponentModel.ISupportInitialize).EndInit()
 		Me.TabControl2.ResumeLayout(False)
