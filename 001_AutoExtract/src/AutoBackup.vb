@@ -66,7 +66,7 @@ Public Class AutoBackup
 	Dim Prefs(20, 2)
 	Private Sub logchange(ByVal source As Object, ByVal e As System.IO.FileSystemEventArgs)
 		Dim fname = e.FullPath
-		fname = Mid(fname, InStrRev(fname, "\") + 1)
+		fname = Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1)
 		Dim ext As Object
 		ext = LCase(Mid(fname, InStrRev(fname, ".") + 1))
 		' With no dot, InStrRev gives 0 and ext becomes the whole lowercased name. A dotless,
@@ -165,19 +165,19 @@ bailOut:
 			prefix = Mid(fname, 1, InStrRev(fname, ".") - 1)
 			filename.Text = fname
 			Dim fname1
-			fname1 = Mid(fname, InStrRev(fname, "\") + 1)
+			fname1 = Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1)
 			ext = LCase(Mid(fname1, InStrRev(fname1, ".") + 1))
 			path = Replace(fname, txt_watchpath.Text, "")
-			path = Mid(path, 1, InStrRev(path, "\"))
-			' Unlike processFile, only a bare "\" is cleared here; a leading backslash on a deeper
-			' path is kept.
-			If path = "\" Then
+			path = Mid(path, 1, InStrRev(path, System.IO.Path.DirectorySeparatorChar))
+			' Unlike processFile, only a bare separator is cleared here; a leading separator on a
+			' deeper path is kept.
+			If path = System.IO.Path.DirectorySeparatorChar Then
 				path = ""
 			End If
 
 			Select Case renameConvention.Text
 				Case "filename.ext.bk0000"
-					path = saveToFolder & "\" & path & fname1 & ".bk"
+					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path & fname1 & ".bk"
 					lasttmp = -1
 					' This convention stops at the first missing number. The other two check all
 					' 10000 numbers.
@@ -194,7 +194,7 @@ bailOut:
 					Next tmp
 
 				Case "bk0000.filename.ext"
-					path = saveToFolder & "\" & path & "bk"
+					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path & "bk"
 					lasttmp = -1
 					For tmp = 0 To 9999
 						If System.IO.File.Exists(path & delleading(tmp) & "." & fname1) Then
@@ -207,7 +207,7 @@ bailOut:
 					Next tmp
 				Case "filename.bk0000.ext"
 					Dim fname2 = Replace(fname1, ext, "")
-					path = saveToFolder & "\" & path
+					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path
 					lasttmp = -1
 					For tmp = 0 To 9999
 						If System.IO.File.Exists(path & fname2 & "bk" & delleading(tmp) & "." & ext) Then
@@ -254,7 +254,7 @@ bailOut:
 				End If
 			Next
 			If ignore = 0 Then
-				necItem = fileList.Items.Add(Mid(fname, InStrRev(fname, "\") + 1))
+				necItem = fileList.Items.Add(Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1))
 				necItem.SubItems.Add(fname)
 				fileList.Refresh()
 				filesInQueue.Text = fileList.Items.Count
@@ -327,23 +327,23 @@ Bail:
 				removeFromList()
 			End Try
 			filename.Text = fname
-			fname1 = Mid(fname, InStrRev(fname, "\") + 1)
+			fname1 = Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1)
 			ext = LCase(Mid(fname1, InStrRev(fname1, ".") + 1))
 			' The watch folder is cut from the front to leave the relative folder. For watch
 			' "C:\src" and file "C:\src\a\b.txt": "\a\b.txt", then "\a\", then "a\", which gives
 			' "D:\bk\a\b.txt.bk0000".
 			path = Replace(fname, txt_watchpath.Text, "")
-			path = Mid(path, 1, InStrRev(path, "\"))
+			path = Mid(path, 1, InStrRev(path, System.IO.Path.DirectorySeparatorChar))
 
-			If path = "\" Then
+			If path = System.IO.Path.DirectorySeparatorChar Then
 				path = ""
 			End If
 
-			If Mid(path, 1, 1) = "\" Then
+			If Mid(path, 1, 1) = System.IO.Path.DirectorySeparatorChar Then
 				path = Mid(path, 2)
 			End If
-			' Drops one trailing backslash so the joins below do not produce a doubled separator.
-			If Mid(saveToFolder, Len(saveToFolder)) = "\" Then
+			' Drops one trailing separator so the joins below do not produce a doubled separator.
+			If Mid(saveToFolder, Len(saveToFolder)) = System.IO.Path.DirectorySeparatorChar Then
 				saveToFolder = Mid(saveToFolder, 1, Len(saveToFolder) - 1)
 			End If
 
@@ -356,7 +356,7 @@ Bail:
 
 				Case "filename.ext.bk0000"
 					' copy file to new location
-					path = saveToFolder & "\" & path & fname1 & ".bk"
+					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path & fname1 & ".bk"
 					lasttmp = -1
 					' Slots run from 0 to backupCopies inclusive, so up to backupCopies + 1
 					' versions are kept. The first missing slot gets the new copy. With
@@ -388,7 +388,7 @@ Bail:
 					' end file copy
 
 					Dim path2
-					path2 = Mid(path, 1, InStrRev(path, "\"))
+					path2 = Mid(path, 1, InStrRev(path, System.IO.Path.DirectorySeparatorChar))
 					' Writes the target folder to error.log on every copy, whether or not the copy
 					' happens.
 					saveErrorLog("Create:" & path2)
@@ -400,7 +400,7 @@ Bail:
 					End If
 				Case "bk0000.filename.ext"
 					' copy file to new location
-					path = saveToFolder & "\" & path & "bk"
+					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path & "bk"
 					lasttmp = -1
 					For tmp2 = 0 To backupCopies
 						renamer = path & leading(tmp2)
@@ -426,7 +426,7 @@ Bail:
 					' end file copy
 
 					Dim path2
-					path2 = Mid(path, 1, InStrRev(path, "\"))
+					path2 = Mid(path, 1, InStrRev(path, System.IO.Path.DirectorySeparatorChar))
 					saveErrorLog("Create:" & path2)
 					If System.IO.File.Exists(fname) Then
 						System.IO.Directory.CreateDirectory(path2)
@@ -435,7 +435,7 @@ Bail:
 				Case "filename.bk0000.ext"
 					' copy file to new location
 					fname2 = Replace(fname1, ext, "")
-					path = saveToFolder & "\" & path
+					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path
 					lasttmp = -1
 					For tmp2 = 0 To backupCopies
 						renamer = path & fname2 & "bk" & leading(tmp2) & "." & ext
@@ -461,7 +461,7 @@ Bail:
 					' end file copy
 
 					Dim path2
-					path2 = Mid(path, 1, InStrRev(path, "\"))
+					path2 = Mid(path, 1, InStrRev(path, System.IO.Path.DirectorySeparatorChar))
 					saveErrorLog("Create:" & path2)
 					If System.IO.File.Exists(fname) Then
 
@@ -504,22 +504,23 @@ Bail:
 		End If
 
 		watchfolder = New System.IO.FileSystemWatcher()
-		watchfolder.Path = txt_watchpath.Text
 		watchfolder.Filter = "*.*"
-		' Changed events come only from the attribute changes in this filter. LastWrite and Size
-		' are not included.
+		' Changed events come from new content (LastWrite) and attribute changes.
 		watchfolder.NotifyFilter = System.IO.NotifyFilters.DirectoryName
 		watchfolder.NotifyFilter = watchfolder.NotifyFilter Or System.IO.NotifyFilters.FileName
 		watchfolder.NotifyFilter = watchfolder.NotifyFilter Or System.IO.NotifyFilters.Attributes
+		watchfolder.NotifyFilter = watchfolder.NotifyFilter Or System.IO.NotifyFilters.LastWrite
 
 		watchfolder.IncludeSubdirectories = True
+		watchfolder.SynchronizingObject = Me
 		AddHandler watchfolder.Changed, AddressOf logchange
 		AddHandler watchfolder.Created, AddressOf logchange
 		AddHandler watchfolder.Deleted, AddressOf logchange
 		AddHandler watchfolder.Renamed, AddressOf logrename
 		Try
-			' Setting this throws when the watch path is missing or invalid. The Catch then resets
-			' the buttons and timer.
+			' Setting the path throws when the watch path is missing or invalid. The Catch then
+			' resets the buttons and timer.
+			watchfolder.Path = txt_watchpath.Text
 			watchfolder.EnableRaisingEvents = True
 			StartButton.Enabled = False
 			stopbutton.Enabled = True
@@ -999,7 +1000,7 @@ Bail:
 				' Entries are added directly, not through addFile. Paths already in the queue can
 				' appear twice.
 				If found = 0 Then
-					necItem = fileList.Items.Add(Mid(prepArray(tmp), InStrRev(prepArray(tmp), "\") + 1))
+					necItem = fileList.Items.Add(Mid(prepArray(tmp), InStrRev(prepArray(tmp), System.IO.Path.DirectorySeparatorChar) + 1))
 					necItem.SubItems.Add(prepArray(tmp))
 				End If
 			Next tmp
