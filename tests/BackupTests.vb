@@ -7,9 +7,11 @@ Public Class BackupTests
 
     Public Sub New()
         UI.Run(Sub()
+                   form.TabControl2.SelectedTab = form.TabPage4
                    If form.StartButton.Enabled Then form.StartButton.PerformClick()
                    form.renameConvention.Text = "filename.ext.bk0000"
                    form.delOnDel.Checked = True
+                   form.logfile.Checked = True
                End Sub)
     End Sub
 

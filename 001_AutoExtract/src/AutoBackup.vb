@@ -910,7 +910,7 @@ Bail:
 	Private Sub checkUpdates_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles checkUpdates.Click
 		Try
 			' Expects WebUpdater.exe in the program folder.
-			Process.Start(Application.StartupPath() & "\WebUpdater.exe")
+			Process.Start(Application.StartupPath() & System.IO.Path.DirectorySeparatorChar & "WebUpdater.exe")
 		Catch
 			MsgBox("Cannot locate Web Update Module please reinstall application", vbCritical, "ZenvaRo Pro")
 		End Try
