@@ -4,7 +4,7 @@
 Usage: ftpserver.py ROOT [PORT] [UPDATE_FILE]
 Serves ROOT on 127.0.0.1 (port 21 by default) to the one user name and password that the updater
 holds. Given UPDATE_FILE, it copies that file into ROOT and writes VERSIONS/AutoBackup.cfg naming it
-as version 1.1.0. Downloads are slowed to 64 KB/s, so that a download can be stopped by hand.
+as version 1.1.0. Downloads are slowed to 16 KB/s, so that a download can be stopped by hand.
 """
 import os
 import shutil
@@ -31,7 +31,7 @@ class Handler(FTPHandler):
 
 authorizer = DummyAuthorizer()
 authorizer.add_user("<FTP_USERNAME>", "<FTP_PASSWORD>", root, perm="elr")
-ThrottledDTPHandler.read_limit = 64 * 1024
+ThrottledDTPHandler.write_limit = 16 * 1024
 handler = Handler
 handler.authorizer = authorizer
 handler.dtp_handler = ThrottledDTPHandler

@@ -101,6 +101,7 @@ Public Class autoUpdate
         performUpdate.Enabled = False
         stopDownload.Visible = True
         updateBox.Visible = True
+        updateBox.BringToFront()
         Me.Refresh()
 
         Try
@@ -184,7 +185,7 @@ Public Class autoUpdate
 
     Private Sub installUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles installUpdate.Click
         MsgBox("Please ensure you have quit the application you are updating before proceeding", MsgBoxStyle.Information, "AutoBackup")
-        System.Diagnostics.Process.Start(Application.StartupPath & "\update.exe")
+        System.Diagnostics.Process.Start(Application.StartupPath & System.IO.Path.DirectorySeparatorChar & "update.exe")
         End
     End Sub
 
