@@ -74,6 +74,19 @@ Public Class BackupTests
     End Sub
 
     <Fact>
+    Public Sub CountdownSyncsWhenItRunsOut()
+        Dim name = SourceFile(Path.Combine("timed", "plan.txt"), "due")
+        Assert.True(IsQueued(name))
+        Threading.Thread.Sleep(500)
+        UI.Run(Sub()
+                   intCounter = 1
+                   form.Timer1_Tick(form.Timer1, EventArgs.Empty)
+                   Assert.Equal("10 min(s)", form.minuteCounter.Text)
+               End Sub)
+        Assert.True(File.Exists(Path.Combine(AutoBackupStart.Backup, "timed", "plan.txt.bk0000")))
+    End Sub
+
+    <Fact>
     Public Sub ExcludedPathsAreSkippedAndRenamesOnlyLogged()
         Dim excluded = SourceFile(Path.Combine("skip", "scratch.tmp"), "x")
         Dim kept = SourceFile(Path.Combine("skip", "kept.txt"), "x")
