@@ -34,9 +34,6 @@ Namespace DevPower.Net
 			End Sub
 		End Class
 
-		Public Sub New()
-		End Sub
-
 		Public Sub New(ByVal container As IContainer)
 			container.Add(Me)
 		End Sub

@@ -12,10 +12,7 @@ Public Class UpdateServer
     Private ReadOnly server As Process
 
     Public Sub New()
-        Dim probe As New TcpListener(Net.IPAddress.Loopback, 0)
-        probe.Start()
-        Port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-        probe.Stop()
+        Port = FreePort()
         Dim script = Path.GetFullPath(Path.Combine(Application.StartupPath, "../../../../stubs/ftpserver.py"))
         server = Process.Start(New ProcessStartInfo("/usr/bin/python3", String.Join(" ", script, Root, Port, Path.Combine(Application.StartupPath, "AutoExtract.exe"))) With {.UseShellExecute = False, .RedirectStandardError = True})
         server.BeginErrorReadLine()
@@ -30,6 +27,14 @@ Public Class UpdateServer
             End Try
         Next
     End Sub
+
+    ''' <summary>A port of 127.0.0.1 that nothing listens on.</summary>
+    Public Shared Function FreePort() As Integer
+        Dim probe As New TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        FreePort = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+    End Function
 
     Public Sub SetOnlineVersion(ByVal major As String, ByVal minor As String, ByVal revision As String, ByVal updateFile As String)
         File.WriteAllLines(Path.Combine(Root, "VERSIONS", "AutoBackup.cfg"), {major, minor, revision, updateFile})

@@ -52,12 +52,8 @@ Public Class WebUpdaterTests
 
     <Fact>
     Public Sub FailedConnectionRetriesWithThePortFromSettings()
-        Dim closed As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        closed.Start()
-        Dim closedPort = CType(closed.LocalEndpoint, Net.IPEndPoint).Port
-        closed.Stop()
         Dim boxes As List(Of String) = Nothing
-        Dim updater = StartUpdater(boxes, closedPort)
+        Dim updater = StartUpdater(boxes, UpdateServer.FreePort())
         Assert.Equal({"Error: Please check connection and settings, and try again"}, boxes)
         UI.Run(Sub()
                    Assert.True(updater.btnCheckFor.Visible)
