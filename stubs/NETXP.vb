@@ -14,6 +14,12 @@ Namespace NETXP.Components
 		Private WithEvents trayIcon As New NotifyIcon()
 		Public Event DoubleClick As EventHandler
 
+		Public Sub New()
+			' End finalizes every object under Mono; the tray icon's finalizer would then wait on X events
+			' that the stopped UI thread never delivers (a stall of up to 40 s), so it is kept out of them.
+			GC.SuppressFinalize(trayIcon)
+		End Sub
+
 		Public Property Icon() As Icon
 			Get
 				Return trayIcon.Icon
