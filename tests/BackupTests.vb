@@ -79,6 +79,9 @@ Public Class BackupTests
         Assert.True(IsQueued(name))
         Threading.Thread.Sleep(500)
         UI.Run(Sub()
+                   ' Saving the settings pauses the countdown only while it writes.
+                   form.savePrefs()
+                   Assert.True(form.Timer1.Enabled)
                    intCounter = 1
                    form.Timer1_Tick(form.Timer1, EventArgs.Empty)
                    Assert.Equal("10 min(s)", form.minuteCounter.Text)
@@ -139,6 +142,21 @@ Public Class BackupTests
     End Sub
 
     <Fact>
+    Public Sub NamesWithNoDotAreBackedUpAndDeletedLikeTheRest()
+        Dim plain = SourceFile(Path.Combine("plain", "README"), "no dot")
+        Assert.True(IsQueued(plain))
+        Dim nextFile = SourceFile(Path.Combine("plain", "next.txt"), "after it")
+        Assert.True(IsQueued(nextFile))
+        Sync()
+        Assert.Equal({"README.bk0000", "next.txt.bk0000"}, Backups("plain"))
+
+        File.Delete(plain)
+        Assert.True(UI.WaitFor(Function() form.fileList.Items.Cast(Of ListViewItem)().Any(Function(row) row.Text = "DELETE")))
+        Sync()
+        Assert.Equal({"next.txt.bk0000"}, Backups("plain"))
+    End Sub
+
+    <Fact>
     Public Sub MissingAndLockedFilesAreReportedAndDropped()
         Dim missing = Path.Combine(AutoBackupStart.Source, "gone.txt")
         Dim locked = SourceFile(Path.Combine("locked", "open.txt"), "busy")
@@ -175,9 +193,9 @@ Public Class BackupTests
                    Assert.True(form.noFolder.Enabled)
                    Assert.False(form.stopbutton.Enabled)
                    form.saveFolder.Text = AutoBackupStart.Backup
-                   form.noFolder.Enabled = False
                    form.StartButton.PerformClick()
                    Assert.True(form.stopbutton.Enabled)
+                   Assert.False(form.noFolder.Enabled)
                End Sub)
     End Sub
 End Class

@@ -162,7 +162,7 @@ bailOut:
 			Dim tmp As Integer
 			Dim lasttmp = -1
 
-			prefix = Mid(fname, 1, InStrRev(fname, ".") - 1)
+			prefix = Mid(fname, 1, Math.Max(InStrRev(fname, ".") - 1, 0))
 			filename.Text = fname
 			Dim fname1
 			fname1 = Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1)
@@ -206,7 +206,7 @@ bailOut:
 
 					Next tmp
 				Case "filename.bk0000.ext"
-					Dim fname2 = Replace(fname1, ext, "")
+					Dim fname2 = Mid(fname1, 1, InStrRev(fname1, "."))
 					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path
 					lasttmp = -1
 					For tmp = 0 To 9999
@@ -320,9 +320,9 @@ Bail:
 			Dim myStream As IO.StreamWriter
 			Dim fname2
 			Try
-				' With no dot in the path the length becomes -1, which Mid rejects. The queue head
-				' is then removed and processing continues.
-				prefix = Mid(fname, 1, InStrRev(fname, ".") - 1)
+				' With no dot in the path the prefix is empty; the file is still backed up and leaves
+				' the queue once, at the end.
+				prefix = Mid(fname, 1, Math.Max(InStrRev(fname, ".") - 1, 0))
 			Catch
 				removeFromList()
 			End Try
@@ -434,7 +434,7 @@ Bail:
 					End If
 				Case "filename.bk0000.ext"
 					' copy file to new location
-					fname2 = Replace(fname1, ext, "")
+					fname2 = Mid(fname1, 1, InStrRev(fname1, "."))
 					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path
 					lasttmp = -1
 					For tmp2 = 0 To backupCopies
@@ -502,6 +502,8 @@ Bail:
 			noFolder.Enabled = True
 			Exit Function
 		End If
+		' The backup folder is there, so the retry stops.
+		noFolder.Enabled = False
 
 		watchfolder = New System.IO.FileSystemWatcher()
 		watchfolder.Filter = "*.*"
@@ -550,6 +552,7 @@ Bail:
 	End Function
 
 	Public Function savePrefs()
+		Dim timerWasOn = Timer1.Enabled
 		Timer1.Enabled = False
 		' saves preferences
 		Dim myStream As IO.StreamWriter
@@ -591,6 +594,7 @@ Bail:
 			tmp2 = SyncTime.Value
 		End If
 		intCounter = SyncTime.Value
+		Timer1.Enabled = timerWasOn
 	End Function
 	Friend attempts As Integer
 	Public Function getPrefs()
@@ -725,8 +729,9 @@ Bail:
 		' Every branch removes item 0, and processFile removes it at the end.
 		For tmp = 0 To fileList.Items.Count
 			' just an icon showing program is running and being active
-			notIcon = New System.Drawing.Icon(Application.StartupPath & "\icons\transfer" & tmpCount & ".ico")
-			NotifyIconEx.Icon = notIcon
+			notIcon = NotifyIconEx.Icon
+			NotifyIconEx.Icon = New System.Drawing.Icon(Application.StartupPath & "\icons\transfer" & tmpCount & ".ico")
+			notIcon.Dispose()
 			tmpCount = tmpCount + 1
 			' Cycles the tray icon through transfer1, transfer2 and transfer3 from the icons
 			' folder. Those files must exist, or constructing the icon throws.
@@ -769,8 +774,9 @@ Bail:
 			filesInQueue.Refresh()
 		Next
 		' final ending icon
-		notIcon = New System.Drawing.Icon(Application.StartupPath & "\icons\waiting.ico")
-		NotifyIconEx.Icon = notIcon
+		notIcon = NotifyIconEx.Icon
+		NotifyIconEx.Icon = New System.Drawing.Icon(Application.StartupPath & "\icons\waiting.ico")
+		notIcon.Dispose()
 
 	End Function
 
@@ -1019,7 +1025,7 @@ Bail:
 	Private Function RecursiveCopyFiles(ByVal sourceDir As String, ByVal destDir As String, ByVal bTop As Boolean) As Boolean
 		Dim bOk As Boolean = True
 		Dim aFolders() As String
-		Dim aFiles() As String
+		Dim aFiles() As String = {}
 
 		Try
 			aFolders = System.IO.Directory.GetDirectories(sourceDir)
@@ -1029,13 +1035,13 @@ Bail:
 				sName = System.IO.Path.GetFileName(sOldFolder)
 				bOk = RecursiveCopyFiles(sOldFolder, System.IO.Path.Combine(destDir, sName), False)
 			Next
+			aFiles = System.IO.Directory.GetFiles(sourceDir)
 
 		Catch ex As Exception
-			' A subfolder that cannot be read is traced and skipped; the rest carry on.
+			' A folder that cannot be read is traced and skipped; the rest carry on.
 			Trace.WriteLine("Error reading directory " & sourceDir)
 		End Try
 
-		aFiles = System.IO.Directory.GetFiles(sourceDir)
 		Dim sOldFile As String
 		Dim sShortFile As String
 		' loop through the files and add them to the list
