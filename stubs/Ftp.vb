@@ -15,6 +15,7 @@ Namespace DevPower.Net
 		Public Property Port As Integer = 21
 		Public Property Passive As Boolean = True
 		Public Property ConnectTimeOutMS As Integer = 30000
+		''' <summary>Held only: here GetFile always returns once its transfer has ended.</summary>
 		Public Property BackgroundTransfer As Boolean
 		''' <summary>The remote folder that the next transfers use.</summary>
 		Public Property CD As String = ""

@@ -86,6 +86,7 @@ Public Class autoUpdate
                 MsgBox("A new version is available for download", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "WebUpdater")
             End If
         Catch
+            Ftp1.Disconnect()
             MsgBox("Error: Please check connection and settings, and try again", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "WebUpdater")
             btnCheckFor.Visible = True
         End Try
@@ -110,7 +111,7 @@ Public Class autoUpdate
             Ftp1.Port = ftpPortNum.Text
             Ftp1.Passive = PASVOn.Checked
             Ftp1.Connect()
-            Ftp1.BackgroundTransfer = True
+            Ftp1.BackgroundTransfer = False
 
             updateSpeed.Text = "Downloading..."
             stopDownload.Visible = True
@@ -136,6 +137,7 @@ Public Class autoUpdate
             End If
             Ftp1.Disconnect()
         Catch
+            Ftp1.Disconnect()
             MsgBox("Cannot find updated file, please try again later", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, UpdateID & " - Web Update")
             ignoreUpdate.Enabled = True
             performUpdate.Enabled = True
