@@ -33,22 +33,14 @@ Public Class autoUpdate
     Private webresp As HttpWebResponse
 
     Public Sub CheckUpdate()
-        Dim curMajor
-        Dim curMinor
-        Dim curRevision
-        Dim curBuild
-        curMajor = VersionMajor
-        curMinor = VersionMinor
-        curRevision = VersionRevision
-        curBuild = VersionBuild
         updateBox.Visible = False
         CurrentVersion.Text = VersionMajor & "." & VersionMinor & "." & VersionBuild
         Me.Show()
         Application.DoEvents()
 
         Try
-            Ftp1.Port = ftpPortNum.Text()
-            Ftp1.Passive = PASVOn.Checked()
+            Ftp1.Port = ftpPortNum.Text
+            Ftp1.Passive = PASVOn.Checked
             Ftp1.Connect()
             Ftp1.BackgroundTransfer = False
 
@@ -63,23 +55,23 @@ Public Class autoUpdate
             Ftp1.CD = "VERSIONS"
             Ftp1.GetFile(updateURL, Application.StartupPath, "onlineVersion.cfg")
 
-            Dim copyFrom2 As New FileStream(Application.StartupPath & "\onlineVersion.cfg", System.IO.FileMode.Open)
-            Dim copyTo2 As New StreamReader(copyFrom2)
-            Dim mVersionMajor = copyTo2.ReadLine()
-            Dim mVersionMinor = copyTo2.ReadLine()
-            Dim mVersionRevision = copyTo2.ReadLine()
-            updateURL = copyTo2.ReadLine
+            Dim fsIn As New FileStream(Application.StartupPath & "\onlineVersion.cfg", System.IO.FileMode.Open)
+            Dim srIn As New StreamReader(fsIn)
+            Dim onlineMajor = srIn.ReadLine()
+            Dim onlineMinor = srIn.ReadLine()
+            Dim onlineRevision = srIn.ReadLine()
+            updateURL = srIn.ReadLine
 
-            copyTo2.Close()
-            copyTo2 = Nothing
-            copyFrom2.Close()
-            copyFrom2 = Nothing
+            srIn.Close()
+            srIn = Nothing
+            fsIn.Close()
+            fsIn = Nothing
 
             Ftp1.Disconnect()
             btnCheckFor.Visible = False
-            updateVersion.Text = mVersionMajor & "." & mVersionMinor & "." & mVersionRevision
+            updateVersion.Text = onlineMajor & "." & onlineMinor & "." & onlineRevision
 
-            If VersionMajor & "." & VersionMinor & "." & VersionBuild = mVersionMajor & "." & mVersionMinor & "." & mVersionRevision Then
+            If VersionMajor & "." & VersionMinor & "." & VersionBuild = onlineMajor & "." & onlineMinor & "." & onlineRevision Then
                 MsgBox("You have the latest version of " & UpdateID, MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "WebUpdater")
                 performUpdate.Enabled = False
             Else
@@ -149,28 +141,28 @@ Public Class autoUpdate
     Private Sub autoUpdate_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         If IO.File.Exists(Application.StartupPath & "\update.cfg") = True Then
-            Dim copyFrom As New FileStream(Application.StartupPath & "\update.cfg", System.IO.FileMode.Open)
-            Dim copyTo As New StreamReader(copyFrom)
-            UpdateID = copyTo.ReadLine
-            copyTo.Close()
-            copyTo = Nothing
-            copyFrom.Close()
-            copyFrom = Nothing
+            Dim fsIn As New FileStream(Application.StartupPath & "\update.cfg", System.IO.FileMode.Open)
+            Dim srIn As New StreamReader(fsIn)
+            UpdateID = srIn.ReadLine
+            srIn.Close()
+            srIn = Nothing
+            fsIn.Close()
+            fsIn = Nothing
         Else
             MsgBox("Error in Updater: Cannot locate application information, reinstall application", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Auto Updater")
             End
 
         End If
         If IO.File.Exists(Application.StartupPath & "\application.ver") = True Then
-            Dim copyFrom As New FileStream(Application.StartupPath & "\application.ver", System.IO.FileMode.Open)
-            Dim copyTo As New StreamReader(copyFrom)
-            VersionMajor = copyTo.ReadLine()
-            VersionMinor = copyTo.ReadLine()
-            VersionBuild = copyTo.ReadLine()
-            copyTo.Close()
-            copyTo = Nothing
-            copyFrom.Close()
-            copyFrom = Nothing
+            Dim fsIn As New FileStream(Application.StartupPath & "\application.ver", System.IO.FileMode.Open)
+            Dim srIn As New StreamReader(fsIn)
+            VersionMajor = srIn.ReadLine()
+            VersionMinor = srIn.ReadLine()
+            VersionBuild = srIn.ReadLine()
+            srIn.Close()
+            srIn = Nothing
+            fsIn.Close()
+            fsIn = Nothing
         Else
             MsgBox("Error in Updater: Cannot locate application information, reinstall application", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Auto Updater")
             End
@@ -192,27 +184,22 @@ Public Class autoUpdate
     End Sub
 
     Private Function ViaLAN() As Boolean
-        Dim mResult As Boolean
         Dim dwFlags As Int32
 
         'Call the API with a holder for the result
         InternetGetConnectedState(dwFlags, 0)
 
         'Get the boolean result
-        mResult = CBool(dwFlags And INTERNET_CONNECTION_LAN)
-
-        Return mResult
+        Return CBool(dwFlags And INTERNET_CONNECTION_LAN)
     End Function
 
     Private Function ViaModem() As Boolean
-        Dim mResult As Boolean
         Dim dwFlags As Int32
         'Call the API with a holder for the result
         InternetGetConnectedState(dwFlags, 0)
 
         'Get the boolean result
-        mResult = CBool(dwFlags And INTERNET_CONNECTION_MODEM)
-        Return mResult
+        Return CBool(dwFlags And INTERNET_CONNECTION_MODEM)
     End Function
 
     Public Function Online() As Boolean
@@ -239,20 +226,16 @@ Public Class autoUpdate
     End Function
 
     Private Function GetSeconds() As Integer
-        GetSeconds = CInt((Environment.TickCount / 1000))
+        GetSeconds = CInt(Environment.TickCount / 1000)
     End Function
 
     Private Sub Ftp1_TransferProgress(ByVal sender As System.Object, ByVal e As DevPower.Net.Ftp.TransferProgressEventArgs) Handles Ftp1.TransferProgress
         downloadProgress.Maximum = e.TotalBytes
-        Dim percent As Object
-
-        percent = e.TransferredBytes
-
         Try
-            downloadProgress.Value = percent
+            downloadProgress.Value = e.TransferredBytes
         Catch
         End Try
-        updateSpeed.Text = CInt(percent / 1024) & "/" & CInt(e.TotalBytes / 1024) & "Kb"
+        updateSpeed.Text = CInt(e.TransferredBytes / 1024) & "/" & CInt(e.TotalBytes / 1024) & "Kb"
 
         If cancelDown = 1 Then
             performUpdate.Visible = True
@@ -263,7 +246,7 @@ Public Class autoUpdate
 
     End Sub
 
-    Private Sub PowerButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSettings.Click
+    Private Sub btnSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSettings.Click
         If btnSettings.Text <> "Back" Then
             settingsBox.BringToFront()
             btnSettings.Text = "Back"
