@@ -15,7 +15,7 @@ Public Class AutoBackup
 	Dim overallCount
 	Dim currentName
 
-	Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+	Private Sub AutoBackup_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		mainForm.txt_watchpath.Text = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop)
 		mainForm.getPrefs()
 
@@ -135,7 +135,7 @@ Public Class AutoBackup
 	Public Function delFile(ByVal fname)
 		' if we aren't delete backups when files do is deleted we don't even do this
 		If delOnDel.Checked = True Then
-			Dim necItem
+			Dim newItem
 			Dim i As Integer
 			For i = 0 To fileList.Items.Count - 1
 				' The first column holds "DELETE" to mark a removal, and beginProcess checks for
@@ -145,8 +145,8 @@ Public Class AutoBackup
 				End If
 			Next i
 
-			necItem = fileList.Items.Add("DELETE")
-			necItem.SubItems.Add(fname)
+			newItem = fileList.Items.Add("DELETE")
+			newItem.SubItems.Add(fname)
 		End If
 bailOut:
 	End Function
@@ -155,14 +155,11 @@ bailOut:
 		' we should never receive a blank name here but just double checking
 		If fname <> "" Then
 			Dim ext
-			Dim prefix
 			Dim path
 			Dim renamer
 			Dim myStream As IO.StreamWriter
 			Dim tmp As Integer
-			Dim lasttmp = -1
 
-			prefix = Mid(fname, 1, Math.Max(InStrRev(fname, ".") - 1, 0))
 			filename.Text = fname
 			Dim fname1
 			fname1 = Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1)
@@ -178,7 +175,6 @@ bailOut:
 			Select Case renameConvention.Text
 				Case "filename.ext.bk0000"
 					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path & fname1 & ".bk"
-					lasttmp = -1
 					' This convention stops at the first missing number. The other two check all
 					' 10000 numbers.
 					For tmp = 0 To 9999
@@ -195,7 +191,6 @@ bailOut:
 
 				Case "bk0000.filename.ext"
 					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path & "bk"
-					lasttmp = -1
 					For tmp = 0 To 9999
 						If System.IO.File.Exists(path & delleading(tmp) & "." & fname1) Then
 							Try
@@ -208,7 +203,6 @@ bailOut:
 				Case "filename.bk0000.ext"
 					Dim fname2 = Mid(fname1, 1, InStrRev(fname1, "."))
 					path = saveToFolder & System.IO.Path.DirectorySeparatorChar & path
-					lasttmp = -1
 					For tmp = 0 To 9999
 						If System.IO.File.Exists(path & fname2 & "bk" & delleading(tmp) & "." & ext) Then
 							Try
@@ -245,7 +239,7 @@ bailOut:
 		Next tmpCount
 
 		If canAdd = 1 Then
-			Dim necItem As New ListViewItem
+			Dim newItem As ListViewItem
 			Dim ignore As Integer = 0
 			Dim tmp As Integer
 			For tmp = 0 To exclusions.Items.Count - 1
@@ -254,8 +248,8 @@ bailOut:
 				End If
 			Next
 			If ignore = 0 Then
-				necItem = fileList.Items.Add(Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1))
-				necItem.SubItems.Add(fname)
+				newItem = fileList.Items.Add(Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1))
+				newItem.SubItems.Add(fname)
 				fileList.Refresh()
 				filesInQueue.Text = fileList.Items.Count
 				filesInQueue.Refresh()
@@ -314,18 +308,10 @@ Bail:
 		If fname <> "" Then
 			Dim ext
 			Dim fname1
-			Dim prefix
 			Dim path
 			Dim renamer
 			Dim myStream As IO.StreamWriter
 			Dim fname2
-			Try
-				' With no dot in the path the prefix is empty; the file is still backed up and leaves
-				' the queue once, at the end.
-				prefix = Mid(fname, 1, Math.Max(InStrRev(fname, ".") - 1, 0))
-			Catch
-				removeFromList()
-			End Try
 			filename.Text = fname
 			fname1 = Mid(fname, InStrRev(fname, System.IO.Path.DirectorySeparatorChar) + 1)
 			ext = LCase(Mid(fname1, InStrRev(fname1, ".") + 1))
@@ -380,7 +366,7 @@ Bail:
 						' freed by the previous step. Running them in descending order would make
 						' Move hit an existing file.
 						For tmp2 = 1 To backupCopies
-							System.IO.File.Move(path & leading(tmp2), path & leading(CInt(tmp2 - 1)))
+							System.IO.File.Move(path & leading(tmp2), path & leading(tmp2 - 1))
 						Next tmp2
 						lasttmp = backupCopies
 					End If
@@ -416,7 +402,7 @@ Bail:
 						' need to delete the first one and move all the files up one
 						System.IO.File.Delete(path & leading(0) & "." & fname1)
 						For tmp3 = 1 To backupCopies
-							System.IO.File.Move(path & leading(tmp3) & "." & fname1, path & leading(CInt(tmp3 - 1)) & "." & fname1)
+							System.IO.File.Move(path & leading(tmp3) & "." & fname1, path & leading(tmp3 - 1) & "." & fname1)
 						Next tmp3
 
 						lasttmp = backupCopies
@@ -451,7 +437,7 @@ Bail:
 						' need to delete the first one and move all the files up one
 						System.IO.File.Delete(path & fname2 & "bk" & leading(0) & "." & ext)
 						For tmp3 = 1 To backupCopies
-							System.IO.File.Move(path & fname2 & "bk" & leading(tmp3) & "." & ext, path & fname2 & "bk" & leading(CInt(tmp3 - 1)) & "." & ext)
+							System.IO.File.Move(path & fname2 & "bk" & leading(tmp3) & "." & ext, path & fname2 & "bk" & leading(tmp3 - 1) & "." & ext)
 						Next tmp3
 
 						lasttmp = backupCopies
@@ -587,12 +573,6 @@ Bail:
 		eStream.Flush()
 		eStream.Close()
 		eStream = Nothing
-		Dim tmp2
-		If SyncTime.Value = 0 Then
-			tmp2 = 1000
-		Else
-			tmp2 = SyncTime.Value
-		End If
 		intCounter = SyncTime.Value
 		Timer1.Enabled = timerWasOn
 	End Function
@@ -828,7 +808,7 @@ Bail:
 	''' <summary>
 	''' End terminates the process, so preferences must be saved before it.
 	''' </summary>
-	Private Sub Form1_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+	Private Sub AutoBackup_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
 		stopWatch()
 		savePrefs()
 		End
@@ -895,7 +875,7 @@ Bail:
 	''' The first activation hides the form so the program starts in the tray. programReady makes
 	''' this happen once.
 	''' </summary>
-	Private Sub Form1_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+	Private Sub AutoBackup_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
 		If programReady = False Then
 			Me.Visible = False
 			WindowState = System.Windows.Forms.FormWindowState.Normal
@@ -913,10 +893,10 @@ Bail:
 		fileList.Refresh()
 	End Sub
 
-	Private Sub checkUpdates_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles checkUpdates.Click
+	Private Sub checkUpdates_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles checkUpdates.Click
 		Try
 			' Expects WebUpdater.exe in the program folder.
-			Process.Start(Application.StartupPath() & System.IO.Path.DirectorySeparatorChar & "WebUpdater.exe")
+			Process.Start(Application.StartupPath & System.IO.Path.DirectorySeparatorChar & "WebUpdater.exe")
 		Catch
 			MsgBox("Cannot locate Web Update Module please reinstall application", vbCritical, "ZenvaRo Pro")
 		End Try
@@ -977,7 +957,7 @@ Bail:
 	Private Sub fullBackup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles fullBackup.Click
 		' An enabled Stop button is the only sign here that monitoring is running.
 		If stopbutton.Enabled = False Then
-			Dim doit = MsgBox("You must have the monitoring started before you can perform a full backup.", vbOKOnly, "AutoBackup")
+			MsgBox("You must have the monitoring started before you can perform a full backup.", vbOKOnly, "AutoBackup")
 			Exit Sub
 		End If
 
@@ -988,7 +968,7 @@ Bail:
 			prepList = ""
 			prepCount = 0
 			RecursiveCopyFiles(txt_watchpath.Text, "", True)
-			Dim necItem
+			Dim newItem
 			Dim prepArray
 			prepArray = Split(prepList, vbCrLf)
 			Dim tmp As Integer
@@ -1006,8 +986,8 @@ Bail:
 				' Entries are added directly, not through addFile. Paths already in the queue can
 				' appear twice.
 				If found = 0 Then
-					necItem = fileList.Items.Add(Mid(prepArray(tmp), InStrRev(prepArray(tmp), System.IO.Path.DirectorySeparatorChar) + 1))
-					necItem.SubItems.Add(prepArray(tmp))
+					newItem = fileList.Items.Add(Mid(prepArray(tmp), InStrRev(prepArray(tmp), System.IO.Path.DirectorySeparatorChar) + 1))
+					newItem.SubItems.Add(prepArray(tmp))
 				End If
 			Next tmp
 			fileList.Enabled = True
@@ -1043,10 +1023,8 @@ Bail:
 		End Try
 
 		Dim sOldFile As String
-		Dim sShortFile As String
 		' loop through the files and add them to the list
 		For Each sOldFile In aFiles
-			sShortFile = System.IO.Path.GetFileName(sOldFile)
 			Try
 				prepList = prepList & sOldFile & vbCrLf
 				prepCount = prepCount + 1
