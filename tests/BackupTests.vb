@@ -1,6 +1,6 @@
 Imports AutoExtract
 
-''' <summary>Monitoring, queueing and syncing through AutoBackup's own controls (jobs A3 to A7).</summary>
+''' <summary>Monitoring, queueing and syncing through AutoBackup's own controls.</summary>
 <Collection("AutoBackup")>
 Public Class BackupTests
     Private ReadOnly form As AutoBackup = mainForm

@@ -1,6 +1,6 @@
 Imports AutoExtract
 
-''' <summary>Settings, exclusions, the queue's Remove Item and the Updates button (jobs A8 to A10, A13).</summary>
+''' <summary>Settings, exclusions, the queue's Remove Item and the Updates button.</summary>
 <Collection("AutoBackup")>
 Public Class SettingsTests
     Private ReadOnly form As AutoBackup = mainForm
