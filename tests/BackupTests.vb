@@ -36,6 +36,10 @@ Public Class BackupTests
         Return UI.WaitFor(Function() form.fileList.Items.Cast(Of ListViewItem)().Any(Function(row) row.SubItems(1).Text = name))
     End Function
 
+    Private Function IsQueuedForDeletion(ByVal name As String) As Boolean
+        Return UI.WaitFor(Function() form.fileList.Items.Cast(Of ListViewItem)().Any(Function(row) row.Text = "DELETE" AndAlso row.SubItems(1).Text = name))
+    End Function
+
     ''' <summary>Lets the watcher's last events for a change arrive, then presses Sync Now.</summary>
     Private Function Sync() As List(Of String)
         Threading.Thread.Sleep(500)
@@ -121,7 +125,7 @@ Public Class BackupTests
         Assert.Equal({"v2", "v3", "v4"}, {slot0, slot1, slot2}.Select(Function(slot) File.ReadAllText(Path.Combine(target, slot))))
 
         File.Delete(name)
-        Assert.True(UI.WaitFor(Function() form.fileList.Items.Cast(Of ListViewItem)().Any(Function(row) row.Text = "DELETE" AndAlso row.SubItems(1).Text = name)))
+        Assert.True(IsQueuedForDeletion(name))
         Sync()
         Assert.Empty(Backups(folder))
         Assert.Contains(" : Deleted ", File.ReadAllText(AutoBackupStart.Setting("AutoBackup.log")))
@@ -151,7 +155,7 @@ Public Class BackupTests
         Assert.Equal({"README.bk0000", "next.txt.bk0000"}, Backups("plain"))
 
         File.Delete(plain)
-        Assert.True(UI.WaitFor(Function() form.fileList.Items.Cast(Of ListViewItem)().Any(Function(row) row.Text = "DELETE")))
+        Assert.True(IsQueuedForDeletion(plain))
         Sync()
         Assert.Equal({"next.txt.bk0000"}, Backups("plain"))
     End Sub
